@@ -30,6 +30,7 @@ Public Class WizardPanel
             With e.Graphics
                 Dim font As Font = New Font("Verdana", 10)
                 Dim rect As Rectangle = New Rectangle(0, 0, Me.Width, Me.Height)
+                .DrawString(Me.Name, font, Brushes.Black, rect)
                 font.Dispose()
             End With
         End If
@@ -99,6 +100,8 @@ Public Class WizardPanel
         ' This always restarts at the first panel.
         m_ActiveUIIndex = 0
         m_ActiveUI = m_UIPanels(m_ActiveUIIndex)
+        m_ActiveUI.Enabled = True
+        m_ActiveUI.Visible = True
         m_ActiveUI.BringToFront()
     End Sub
 
