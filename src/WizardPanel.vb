@@ -73,7 +73,8 @@ Public Class WizardPanel
         Dim pan As Panel = DirectCast(sender, Panel)
         Dim counter = 0
 
-        If m_UIPanels Is Nothing Then
+        ' A panel that is no longer in the list (UIPanels was set again) is ignored.
+        If m_UIPanels Is Nothing OrElse Array.IndexOf(m_UIPanels, pan) < 0 Then
             Return
         End If
         ' The upper bound is Length - 2, so the new array has one slot fewer than the old one. For

@@ -83,6 +83,9 @@ Public Class WizardPanelTests
     Public Sub APanelDisposedElsewhereDropsOut()
         m_Panels(1).Dispose()
         Assert.Equal({m_Panels(0), m_Panels(2)}, m_Wizard.UIPanels)
+        m_Wizard.UIPanels = {m_Panels(2)}
+        m_Panels(0).Dispose()
+        Assert.Equal({m_Panels(2)}, m_Wizard.UIPanels)
     End Sub
 
     <Fact>
