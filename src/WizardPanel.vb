@@ -116,10 +116,9 @@ Public Class WizardPanel
 
         RaiseEvent OnNextUI(e)
         If e.CanMoveNextUI Then
-            ' Hide + Blend adds distinct bits, so it equals Or. The host form fades out over 100
-            ' ms before the panels swap and fades back in afterwards. m_form is set only in
-            ' StartWizard, so that must run first.
-            AnimateWindow(m_form.Handle.ToInt32, 100, AnimateStyles.Hide + AnimateStyles.Blend)
+            ' The host form fades out over 100 ms before the panels swap and fades back in
+            ' afterwards. m_form is set only in StartWizard, so that must run first.
+            AnimateWindow(m_form.Handle.ToInt32, 100, AnimateStyles.Hide Or AnimateStyles.Blend)
             m_ActiveUI.Enabled = False
             m_ActiveUI.Visible = False
             m_ActiveUIIndex += 1
@@ -148,7 +147,7 @@ Public Class WizardPanel
         RaiseEvent OnPrevUI(e)
         If e.CanMoveNextUI Then
 
-            AnimateWindow(m_form.Handle.ToInt32, 100, AnimateStyles.Hide + AnimateStyles.Blend)
+            AnimateWindow(m_form.Handle.ToInt32, 100, AnimateStyles.Hide Or AnimateStyles.Blend)
             m_ActiveUI.Enabled = False
             m_ActiveUI.Visible = False
             m_ActiveUIIndex -= 1
