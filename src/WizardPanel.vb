@@ -51,9 +51,6 @@ Public Class WizardPanel
                 m_UIPanels = Nothing
             Else
                 m_UIPanels = value
-                If m_UIPanels Is Nothing Then
-                    Return
-                End If
                 ' All panels are docked to fill and stacked. Only the one brought to front is
                 ' seen.
                 Me.Controls.Clear()
