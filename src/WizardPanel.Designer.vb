@@ -6,7 +6,7 @@ Partial Class WizardPanel
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If Not (m_UIPanels Is Nothing) Then
+            If m_UIPanels IsNot Nothing Then
                 For Each panel As Panel In m_UIPanels
                     panel.Dispose()
                 Next

@@ -205,7 +205,6 @@ End Class
 Public Class OnUIChangeEventArgs
 
     Public Sub New(ByVal ActiveUIIndex As Integer, ByVal ActiveUI As Panel)
-        MyBase.New()
         Me.m_ActiveUIIndex = ActiveUIIndex
         Me.m_ActiveUI = ActiveUI
     End Sub
