@@ -18,7 +18,7 @@ Public Class WizardPanel
     ''' <remarks></remarks>
     Public Event OnNextUI(ByVal e As OnUIChangeEventArgs)
     ''' <summary>
-    ''' occurs when the UI is about to be back to the previes one.
+    ''' occurs when the UI is about to be back to the previous one.
     ''' </summary>
     ''' <param name="e">contains CanMoveNextUI and the index of the active UI.</param>
     ''' <remarks></remarks>
@@ -167,10 +167,10 @@ Public Class WizardPanel
     ''' <summary>
     ''' specifying the type of animation.
     ''' </summary>
-    ''' <remarks></remarks>
+    ''' <remarks>These values are the Win32 AnimateWindow flags and are passed as given.</remarks>
     Public Enum AnimateStyles As Integer
         ''' <summary>
-        ''' These values are the Win32 AnimateWindow flags and are passed as given.
+        ''' slide animation
         ''' </summary>
         Slide = &H40000
         Activate = &H20000
